@@ -1,0 +1,280 @@
+Partial Public Class OperationsEditForm
+    Inherits System.Windows.Forms.Form
+
+    Public Enum ActionType As Byte
+        Add = 0
+        Edit = 1
+    End Enum
+
+    Public Enum GroupsAction As Byte
+        None = 0
+        Reload = 2
+        FindOnly = 4
+    End Enum
+
+#Region "Controls Events"
+
+    Private Sub btnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnOK.Click
+
+        If tbName.Text = "" Then
+            tabOperations.SelectedIndex = 0
+            tbName.Focus()
+            Exit Sub
+        End If
+
+        m_Operation.Operation.Code = RTrim(tbCode.Text)
+        m_Operation.Operation.Name = RTrim(tbName.Text)
+        m_Operation.Operation.BarCode1 = tbBarcode1.Text
+        m_Operation.Operation.BarCode2 = tbBarcode2.Text
+        m_Operation.Operation.BarCode3 = tbBarcode3.Text
+        m_Operation.Operation.Catalog1 = tbCatalog1.Text
+        m_Operation.Operation.Catalog2 = tbCatalog2.Text
+        m_Operation.Operation.Catalog3 = tbCatalog3.Text
+        m_Operation.Operation.Measure1 = cbMeasure1.Text
+        m_Operation.Operation.Measure2 = cbMeasure2.Text
+        If m_Action = ActionType.Add Then
+            m_Operation.Operation.PriceIn = 0
+            m_Operation.Operation.PriceOut1 = 0
+            m_Operation.Operation.PriceOut2 = 0
+            m_Operation.Operation.PriceOut3 = 0
+            m_Operation.Operation.PriceOut4 = 0
+            m_Operation.Operation.PriceOut5 = 0
+            m_Operation.Operation.PriceOut6 = 0
+            m_Operation.Operation.PriceOut7 = 0
+            m_Operation.Operation.PriceOut8 = 0
+            m_Operation.Operation.PriceOut9 = 0
+            m_Operation.Operation.PriceOut10 = 0
+        End If
+        m_Operation.Operation.Description = tbDescription.Text
+        If tbRatio.Text = "" Then tbRatio.Text = "0"
+        Try
+            m_Operation.Operation.Ratio = Convert.ToDouble(tbRatio.Text)
+        Catch x As Exception
+            m_Operation.Operation.Ratio = 0
+        End Try
+        If tbMinQtty.Text = "" Then tbMinQtty.Text = "0"
+        Try
+            m_Operation.Operation.MinQtty = Convert.ToDouble(tbMinQtty.Text)
+        Catch x As Exception
+            m_Operation.Operation.MinQtty = 0
+        End Try
+        If tbNominalQtty.Text = "" Then tbNominalQtty.Text = "0"
+        Try
+            m_Operation.Operation.NominalQtty = Convert.ToDouble(tbNominalQtty.Text)
+        Catch x As Exception
+            m_Operation.Operation.NominalQtty = 0
+        End Try
+        m_Operation.Operation.Type = CType(CByte(cbType.SelectedIndex), Operations.OperationType)
+        m_Operation.Operation.IsVeryUsed = chbIsVeryUsed.Checked
+        If (tabOperations.TabCount = 3 AndAlso _
+            m_Action = ActionType.Add) Then
+            m_Operation.Operation.GroupID = -1
+        End If
+        If m_Operation.Operation.GroupID = 0 Then
+            m_Operation.Operation.GroupID = -1
+        End If
+        m_Operation.Operation.PriceIn = 0
+
+        m_Operation.Validate()
+
+        Select Case m_Action
+            Case ActionType.Add                 'Add new operation
+                Dim sql As String
+                Try
+                    sql = "SELECT Code FROM Operations " & _
+                        "WHERE Code = '" + m_Operation.Operation.Code + "'"
+                    sql = "SELECT Name FROM Operations " & _
+                        "WHERE Name = '" + m_Operation.Operation.Name + "'"
+                Catch ex As Exception
+                End Try
+
+            Case ActionType.Edit                 'Edit operation
+                Try
+                    Dim sql As String = "SELECT Code FROM Operations " & _
+                        "WHERE Code = '" + m_Operation.Operation.Code + "' " + _
+                        "AND ID <> " + CStr(m_Operation.Operation.ID)
+                Catch ex As Exception
+                End Try
+
+        End Select
+
+    End Sub
+
+    Private Sub FillBaseMeasureCombo(ByRef cbMeasure As ComboBox, ByVal selIndex As Integer)
+        cbMeasure.Items.Clear()
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaNumber"))
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaKg"))
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaLitre"))
+
+        Dim myReader As IDataReader
+        Dim strSQL As String = "  SELECT DISTINCT Measure1 FROM Operations WHERE Measure1<>' ' "
+        strSQL += " UNION "
+        strSQL += " SELECT DISTINCT Measure2 FROM Operations WHERE Measure2<>' ' "
+
+        Try
+
+        Catch ex As Exception
+            myReader.Close()
+            myReader.Dispose()
+            cbMeasure.SelectedIndex = 0
+        End Try
+    End Sub
+
+    Private Sub FillExtraMeasureCombo(ByRef cbMeasure As ComboBox, ByVal selIndex As Integer)
+        cbMeasure.Items.Clear()
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaPack"))
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaBox"))
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaPacking"))
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaPackage"))
+        cbMeasure.Items.Add(Operations.Rm.GetString("strMeaCashbox"))
+
+        Dim myReader As IDataReader
+        Dim strSQL As String = "  SELECT DISTINCT Measure1 FROM Operations WHERE Measure1<>' ' "
+        strSQL += " UNION "
+        strSQL += " SELECT DISTINCT Measure2 FROM Operations WHERE Measure2<>' ' "
+
+        Try
+
+        Catch ex As Exception
+            myReader.Close()
+            myReader.Dispose()
+            cbMeasure.SelectedIndex = 0
+        End Try
+    End Sub
+
+    Private Sub FillTypeCombo(ByVal selIndex As Integer)
+        Try
+            cbType.Items.Clear()
+            cbType.Items.Add(Operations.Rm.GetString("strTypeAll"))
+            cbType.Items.Add(Operations.Rm.GetString("strTypeColdKitchen"))
+            cbType.Items.Add(Operations.Rm.GetString("strTypeWarmKitchen"))
+            cbType.Items.Add(Operations.Rm.GetString("strTypeBar"))
+            cbType.Items.Add(Operations.Rm.GetString("strTypeAirBar"))
+            cbType.Items.Add(Operations.Rm.GetString("strTypeOther"))
+            cbType.SelectedIndex = selIndex
+        Catch x As Exception
+            cbType.SelectedIndex = 0
+        End Try
+
+    End Sub
+
+    Private Sub OperationsEditForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
+        tbCode.Focus()
+    End Sub
+
+    Private Sub OperationsEditForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Dim expnodes As New ArrayList
+        Try
+            Me.FormResult = DialogResult.Cancel
+            expnodes = CType(trvGroups.Tag, ArrayList)
+            If m_Operation.Operation.GroupID = 0 Then
+                m_Operation.Operation.GroupID = -1
+            End If
+            ExpNodesCode.Clear()
+            If Not IsNothing(expnodes) Then
+                ExpNodesCode = expnodes
+            End If
+            tabOperations.SelectedIndex = 0
+        Catch x As Exception
+
+        End Try
+    End Sub
+
+    Private Sub OperationsEditForm_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        If Not IsNothing(trvGroups.SelectedNode) Then
+            ExpNodesCode.Add(trvGroups.SelectedNode.Tag)
+        Else
+            ExpNodesCode.Add("000")
+        End If
+        trvGroups.Tag = ExpNodesCode
+    End Sub
+
+    Private Sub OperationsEditForm_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+        If tabOperations.SelectedTab Is TabPage3 Then
+            If e.KeyCode = Keys.F2 Then
+                btnNewGroup_Click(sender, e)
+            End If
+            If e.KeyCode = Keys.F3 Then
+                btnEditGroup_Click(sender, e)
+            End If
+            If e.KeyCode = Keys.Delete Then
+                btnDeleteGroup_Click(sender, e)
+            End If
+        End If
+        If TypeOf Me.ActiveControl Is System.Windows.Forms.TreeView Then
+            Exit Sub
+        End If
+        Select Case e.KeyCode
+            Case Keys.Down
+                System.Windows.Forms.SendKeys.Send("{TAB}")
+            Case Keys.Up
+                System.Windows.Forms.SendKeys.Send("+{TAB}")
+        End Select
+    End Sub
+
+#End Region
+
+#Region "Treeview Controls & Events"
+
+    Private Sub btnNewGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewGroup.Click
+        Dim strCode As String
+        Dim expnodes As New ArrayList
+        expnodes = CType(ExpNodesCode.Clone, ArrayList)
+        strCode = trvGroups.SelectedNode.Tag.ToString()
+        trvGroups.Focus()
+    End Sub
+
+    Private Sub btnEditGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditGroup.Click
+        Dim strCode As String
+        Dim expnodes As New ArrayList
+        expnodes = CType(ExpNodesCode.Clone, ArrayList)
+        strCode = trvGroups.SelectedNode.Tag.ToString()
+        trvGroups.Focus()
+    End Sub
+
+    Private Sub btnDeleteGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteGroup.Click
+        Dim bres As Boolean
+        Dim expnodes As New ArrayList
+        Dim deleteNode As New TreeNode
+        If trvGroups.SelectedNode.GetNodeCount(True) > 0 Then
+        End If
+        If Not bres Then
+            trvGroups.Focus()
+            Exit Sub
+        End If
+        Dim sgnewSelectedNode As String
+
+        expnodes = CType(ExpNodesCode.Clone, ArrayList)
+
+        If Not trvGroups.SelectedNode.NextNode Is Nothing Then
+            sgnewSelectedNode = CStr(trvGroups.SelectedNode.NextNode.Tag)
+        ElseIf Not trvGroups.SelectedNode.PrevNode Is Nothing Then
+            sgnewSelectedNode = CStr(trvGroups.SelectedNode.PrevNode.Tag)
+        ElseIf Not trvGroups.SelectedNode.Parent Is Nothing Then
+            sgnewSelectedNode = CStr(trvGroups.SelectedNode.Parent.Tag)
+        Else
+            sgnewSelectedNode = CStr(trvGroups.Nodes(0).Tag)
+        End If
+        m_RefreshGroups = m_RefreshGroups Or GroupsAction.Reload
+        If trvGroups.SelectedNode.GetNodeCount(True) > 0 Then
+        End If
+        ExpNodesCode.Clear()
+        ExpNodesCode = expnodes
+        trvGroups.Focus()
+    End Sub
+
+    Private Sub trvGroups_AfterExpand(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trvGroups.AfterExpand
+        ExpNodesCode.Add(e.Node.Tag)
+    End Sub
+
+    Private Sub trvGroups_AfterCollapse(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trvGroups.AfterCollapse
+        ExpNodesCode.Remove(e.Node.Tag)
+    End Sub
+
+    Private Sub trvGroups_AfterSelect(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeViewEventArgs) Handles trvGroups.AfterSelect
+        m_RefreshGroups = m_RefreshGroups Or GroupsAction.FindOnly
+    End Sub
+
+#End Region
+
+End Class
