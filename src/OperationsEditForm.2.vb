@@ -10,6 +10,7 @@ Partial Public Class OperationsEditForm
         None = 0
         Reload = 2
         FindOnly = 4
+        All = Reload Or FindOnly
     End Enum
 
 #Region "Controls Events"

@@ -318,7 +318,7 @@ exit_:
         Try
 
             FormResult = Windows.Forms.DialogResult.Cancel
-            If m_Operation.Operation.Search = "" AndAlso dgView.Tag.ToString = String.Empty Then
+            If m_Operation.Operation.Search = "" AndAlso CStr(dgView.Tag) = String.Empty Then
                 dgView.Tag = "0"
 
 

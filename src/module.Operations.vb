@@ -281,6 +281,7 @@ Public Class Operations
                 End If
             End If
             m_Dataset = New DataSet
+            m_Dataset.Load(CreateCommand(strSQL).ExecuteReader, LoadOption.OverwriteChanges, "Operations")
             m_Dataview = m_Dataset.Tables("Operations").DefaultView
             If strSortColumn = "" Then
                 strSortColumn = "Name"
@@ -320,7 +321,20 @@ Public Class Operations
 
 
     Public Function ShowPriceForm(ByVal Statusbar As Object) As DialogResult
+        Return m_OperationsPriceForm.ShowDialog()
+    End Function
 
+    ' A command on the module's connection, its values given as @p0, @p1, ...
+    Public Function CreateCommand(ByVal strSQL As String, ByVal ParamArray Values() As Object) As IDbCommand
+        Dim Command As IDbCommand = pConnection.CreateCommand
+        Command.CommandText = strSQL
+        For i As Integer = 0 To Values.Length - 1
+            Dim Parameter As IDbDataParameter = Command.CreateParameter
+            Parameter.ParameterName = "@p" & i.ToString
+            Parameter.Value = Values(i)
+            Command.Parameters.Add(Parameter)
+        Next
+        Return Command
     End Function
 
     ' Showing the form
