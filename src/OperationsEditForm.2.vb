@@ -84,21 +84,44 @@ Partial Public Class OperationsEditForm
                 Try
                     sql = "SELECT Code FROM Operations " & _
                         "WHERE Code = '" + m_Operation.Operation.Code + "'"
+                    If Not IsNothing(m_Operation.CreateCommand(sql).ExecuteScalar) Then
+                        Refuse(tbCode, "strCodeExists", m_Operation.Operation.Code)
+                        Exit Sub
+                    End If
                     sql = "SELECT Name FROM Operations " & _
                         "WHERE Name = '" + m_Operation.Operation.Name + "'"
+                    If Not IsNothing(m_Operation.CreateCommand(sql).ExecuteScalar) Then
+                        Refuse(tbName, "strNameExists", m_Operation.Operation.Name)
+                        Exit Sub
+                    End If
                 Catch ex As Exception
                 End Try
+                m_Operation.Add()
 
             Case ActionType.Edit                 'Edit operation
                 Try
                     Dim sql As String = "SELECT Code FROM Operations " & _
                         "WHERE Code = '" + m_Operation.Operation.Code + "' " + _
                         "AND ID <> " + CStr(m_Operation.Operation.ID)
+                    If Not IsNothing(m_Operation.CreateCommand(sql).ExecuteScalar) Then
+                        Refuse(tbCode, "strCodeExists", m_Operation.Operation.Code)
+                        Exit Sub
+                    End If
                 Catch ex As Exception
                 End Try
+                m_Operation.Edit()
 
         End Select
+        FormResult = DialogResult.OK
+        Close()
 
+    End Sub
+
+    ' Refuses a value that another item has: a message, and the dialog stays open on its field
+    Private Sub Refuse(ByVal Field As TextBox, ByVal Key As String, ByVal Value As String)
+        MessageBox.Show(m_Operation.GetResStringWithParams(Operations.Rm.GetString(Key), Value), Text)
+        tabOperations.SelectedIndex = 0
+        Field.Focus()
     End Sub
 
     Private Sub FillBaseMeasureCombo(ByRef cbMeasure As ComboBox, ByVal selIndex As Integer)
@@ -113,7 +136,13 @@ Partial Public Class OperationsEditForm
         strSQL += " SELECT DISTINCT Measure2 FROM Operations WHERE Measure2<>' ' "
 
         Try
-
+            myReader = m_Operation.CreateCommand(strSQL).ExecuteReader
+            While myReader.Read
+                If Not cbMeasure.Items.Contains(myReader(0).ToString) Then cbMeasure.Items.Add(myReader(0).ToString)
+            End While
+            myReader.Close()
+            myReader.Dispose()
+            cbMeasure.SelectedIndex = selIndex
         Catch ex As Exception
             myReader.Close()
             myReader.Dispose()
@@ -135,7 +164,13 @@ Partial Public Class OperationsEditForm
         strSQL += " SELECT DISTINCT Measure2 FROM Operations WHERE Measure2<>' ' "
 
         Try
-
+            myReader = m_Operation.CreateCommand(strSQL).ExecuteReader
+            While myReader.Read
+                If Not cbMeasure.Items.Contains(myReader(0).ToString) Then cbMeasure.Items.Add(myReader(0).ToString)
+            End While
+            myReader.Close()
+            myReader.Dispose()
+            cbMeasure.SelectedIndex = selIndex
         Catch ex As Exception
             myReader.Close()
             myReader.Dispose()

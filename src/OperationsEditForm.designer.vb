@@ -84,6 +84,7 @@ Partial Public Class OperationsEditForm
         '
         'TabPage1
         '
+        ' The pages set no error properties: Mono's ErrorProvider can't put its icon on a TabControl.
         Me.TabPage1.AccessibleDescription = resources.GetString("TabPage1.AccessibleDescription")
         Me.TabPage1.AccessibleName = resources.GetString("TabPage1.AccessibleName")
         Me.TabPage1.Anchor = CType(resources.GetObject("TabPage1.Anchor"), System.Windows.Forms.AnchorStyles)
@@ -107,10 +108,7 @@ Partial Public Class OperationsEditForm
         Me.TabPage1.Controls.Add(Me.tbCode)
         Me.TabPage1.Dock = CType(resources.GetObject("TabPage1.Dock"), System.Windows.Forms.DockStyle)
         Me.TabPage1.Enabled = CType(resources.GetObject("TabPage1.Enabled"), Boolean)
-        Me.OperationErrorProvider.SetError(Me.TabPage1, resources.GetString("TabPage1.Error"))
         Me.TabPage1.Font = CType(resources.GetObject("TabPage1.Font"), System.Drawing.Font)
-        Me.OperationErrorProvider.SetIconAlignment(Me.TabPage1, CType(resources.GetObject("TabPage1.IconAlignment"), System.Windows.Forms.ErrorIconAlignment))
-        Me.OperationErrorProvider.SetIconPadding(Me.TabPage1, CType(resources.GetObject("TabPage1.IconPadding"), Integer))
         Me.TabPage1.ImageIndex = CType(resources.GetObject("TabPage1.ImageIndex"), Integer)
         Me.TabPage1.ImeMode = CType(resources.GetObject("TabPage1.ImeMode"), System.Windows.Forms.ImeMode)
         Me.TabPage1.Location = CType(resources.GetObject("TabPage1.Location"), System.Drawing.Point)
@@ -537,10 +535,7 @@ Partial Public Class OperationsEditForm
         Me.TabPage2.Controls.Add(Me.tbRatio)
         Me.TabPage2.Dock = CType(resources.GetObject("TabPage2.Dock"), System.Windows.Forms.DockStyle)
         Me.TabPage2.Enabled = CType(resources.GetObject("TabPage2.Enabled"), Boolean)
-        Me.OperationErrorProvider.SetError(Me.TabPage2, resources.GetString("TabPage2.Error"))
         Me.TabPage2.Font = CType(resources.GetObject("TabPage2.Font"), System.Drawing.Font)
-        Me.OperationErrorProvider.SetIconAlignment(Me.TabPage2, CType(resources.GetObject("TabPage2.IconAlignment"), System.Windows.Forms.ErrorIconAlignment))
-        Me.OperationErrorProvider.SetIconPadding(Me.TabPage2, CType(resources.GetObject("TabPage2.IconPadding"), Integer))
         Me.TabPage2.ImageIndex = CType(resources.GetObject("TabPage2.ImageIndex"), Integer)
         Me.TabPage2.ImeMode = CType(resources.GetObject("TabPage2.ImeMode"), System.Windows.Forms.ImeMode)
         Me.TabPage2.Location = CType(resources.GetObject("TabPage2.Location"), System.Drawing.Point)
@@ -890,10 +885,7 @@ Partial Public Class OperationsEditForm
         Me.TabPage3.Controls.Add(Me.trvGroups)
         Me.TabPage3.Dock = CType(resources.GetObject("TabPage3.Dock"), System.Windows.Forms.DockStyle)
         Me.TabPage3.Enabled = CType(resources.GetObject("TabPage3.Enabled"), Boolean)
-        Me.OperationErrorProvider.SetError(Me.TabPage3, resources.GetString("TabPage3.Error"))
         Me.TabPage3.Font = CType(resources.GetObject("TabPage3.Font"), System.Drawing.Font)
-        Me.OperationErrorProvider.SetIconAlignment(Me.TabPage3, CType(resources.GetObject("TabPage3.IconAlignment"), System.Windows.Forms.ErrorIconAlignment))
-        Me.OperationErrorProvider.SetIconPadding(Me.TabPage3, CType(resources.GetObject("TabPage3.IconPadding"), Integer))
         Me.TabPage3.ImageIndex = CType(resources.GetObject("TabPage3.ImageIndex"), Integer)
         Me.TabPage3.ImeMode = CType(resources.GetObject("TabPage3.ImeMode"), System.Windows.Forms.ImeMode)
         Me.TabPage3.Location = CType(resources.GetObject("TabPage3.Location"), System.Drawing.Point)

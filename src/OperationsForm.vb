@@ -201,10 +201,13 @@ exit_:
             If m_Operation.IsUsed Then
                 M = m_Operation.GetResStringWithParams(Operations.Rm.GetString("strOperationIsUsed") _
                 , m_Operation.Operation.Name)
-
+                MessageBox.Show(M, Text)
             Else
                 M = m_Operation.GetResStringWithParams(Operations.Rm.GetString("strDelPrompt") _
                     , dgView.Item(dgView.CurrentRowIndex, 1).ToString)
+                If MessageBox.Show(M, Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> Windows.Forms.DialogResult.Yes Then
+                    GoTo exit_
+                End If
                 ' The row count and position are captured before the delete so the grid can return
                 ' to the same position afterwards.
                 VisRows = dgView.VisibleRowCount

@@ -393,6 +393,8 @@ Public Class Operations
         strSQL = strSQL & CStr(Operation.GroupID) & ")"
 
         Try
+            CreateCommand(strSQL).ExecuteNonQuery()
+            Result = CInt(CreateCommand("SELECT MAX(ID) FROM Operations").ExecuteScalar)
         Catch ex As Exception
             Return False
         End Try
@@ -431,6 +433,7 @@ Public Class Operations
         strSQL = strSQL & " WHERE ID = " & Operation.ID
 
         Try
+            CreateCommand(strSQL).ExecuteNonQuery()
         Catch ex As Exception
             Return False
         End Try
@@ -446,6 +449,7 @@ Public Class Operations
         strSQL = strSQL & " GroupID = " & CStr(groupID)
         strSQL = strSQL & " WHERE ID = " & OperationID
         Try
+            CreateCommand(strSQL).ExecuteNonQuery()
         Catch ex As Exception
             Return
         End Try
@@ -461,6 +465,7 @@ Public Class Operations
         Dim strSQL As String = "DELETE FROM Operations WHERE ID = " & Operation.ID
 
         Try
+            CreateCommand(strSQL).ExecuteNonQuery()
         Catch ex As Exception
             Return False
         End Try
@@ -468,6 +473,7 @@ Public Class Operations
         strSQL = "DELETE FROM store WHERE OperationID = " & Operation.ID
 
         Try
+            CreateCommand(strSQL).ExecuteNonQuery()
         Catch ex As Exception
             Return False
         End Try
@@ -486,6 +492,7 @@ Public Class Operations
         Try
             Dim strSQL As String = " SELECT TOP 1 ID FROM operations "
             strSQL = strSQL & " WHERE OperationID = " & Operation.ID
+            Result = CLng(CreateCommand(strSQL).ExecuteScalar)
             If Result > 0 Then Return True
         Catch ex As Exception
             Return False
@@ -830,6 +837,7 @@ Public Class Operations
         strSQL = strSQL & " OR Catalog3 = '" & Search & "')"
 
         Try
+            DataReader = CreateCommand(strSQL).ExecuteReader
         Catch ex As Exception
             Return False
         End Try
