@@ -669,13 +669,18 @@ exit_:
 
 
         For r = 0 To dv.Count - 1
-            m_Operation.LoadOperation(r)
-            pos = m_Operation.SelectedOperations.IndexOf(m_Operation.Operation)
+            If dgView.IsSelected(r) Then
+                m_Operation.LoadOperation(r)
+                pos = m_Operation.SelectedOperations.IndexOf(m_Operation.Operation)
+                If pos = -1 Then m_Operation.SelectedOperations.Add(m_Operation.Operation)
+            End If
         Next
+        m_Operation.LoadOperation(dgView.CurrentRowIndex)
 
     End Sub
     ''' <summary>
-    ''' With nothing selected, only the current row is reselected.
+    ''' With nothing selected, only the current row is reselected; otherwise the rows of the
+    ''' selected items that the view shows.
     ''' </summary>
     Private Sub SetSelectedOperations()
         If m_Operation.SelectedOperations.Count = 0 Then
@@ -685,6 +690,12 @@ exit_:
             End If
             Exit Sub
         End If
+        Dim Op As Operations.TOperation, r As Integer
+        For r = 0 To CType(dgView.DataSource, DataView).Count - 1
+            For Each Op In m_Operation.SelectedOperations
+                If Op.ID = m_Operation.GetID(r) Then dgView.Select(r)
+            Next
+        Next
     End Sub
     ''' <summary>
     ''' While the window is picking items, a double-click accepts as OK does. Otherwise it opens the

@@ -308,6 +308,7 @@ Public Class Operations
             End If
 
             m_OperationsForm.dgView.DataSource = m_Dataview
+            KeepGridHandle()
             Cm = m_OperationsForm.dgView.BindingContext.Item(m_Dataview)
 
             If Index <> 0 Then Cm.Position = Index
@@ -341,11 +342,18 @@ Public Class Operations
     Public Function ShowForm() As DialogResult
         Try
             m_OperationsForm.ShowDialog()
+            KeepGridHandle()
             Return (m_OperationsForm.FormResult)
         Catch ex As Exception
             Return DialogResult.Cancel
         End Try
     End Function
+
+    ' Mono's DataGrid takes a new position only while it has a window handle, which it loses
+    ' when the window closes.
+    Private Sub KeepGridHandle()
+        If Not m_OperationsForm.dgView.IsHandleCreated Then m_OperationsForm.dgView.Handle.ToInt32()
+    End Sub
 
     ' Sort grid by string
     Public Sub SortGridByString(ByVal SortString As String)
@@ -791,6 +799,8 @@ Public Class Operations
         End Select
     End Function
     Private Function ReturnResult(ByVal Match As SearchResultsType) As SearchResult
+        ' Mono's DataView tells nothing when a filter brings rows back into an empty view.
+        Cm.Refresh()
         Cm.Position = 0
         LoadOperation(0)
         Dim Result As SearchResult
@@ -807,6 +817,8 @@ Public Class Operations
     End Function
 
     Private Function ReturnResult(ByVal Match As SearchResultsType, ByVal Position As Integer) As SearchResult
+        ' Mono's DataView tells nothing when a filter brings rows back into an empty view.
+        Cm.Refresh()
         Cm.Position = Position
         LoadOperation(Position)
         Dim Result As SearchResult
