@@ -47,3 +47,10 @@ CREATE TABLE store (
   OperationID integer NOT NULL,
   Qtty double precision NOT NULL DEFAULT 0
 );
+
+-- Item groups: a code is its parent's code plus three digits ("001", "001002").
+CREATE TABLE OperationsGroups (
+  ID serial PRIMARY KEY,
+  Code text NOT NULL,
+  Name text NOT NULL
+);

@@ -71,6 +71,10 @@ Partial Public Class OperationsEditForm
             m_Action = ActionType.Add) Then
             m_Operation.Operation.GroupID = -1
         End If
+        ' The group chosen on the Groups tab; its node's Name is the group's ID (-1 for no group).
+        If Not IsNothing(trvGroups.SelectedNode) Then
+            m_Operation.Operation.GroupID = CInt(trvGroups.SelectedNode.Name)
+        End If
         If m_Operation.Operation.GroupID = 0 Then
             m_Operation.Operation.GroupID = -1
         End If
@@ -194,6 +198,15 @@ Partial Public Class OperationsEditForm
 
     End Sub
 
+    ' The Groups tab fills its tree when it is first shown, on the item's own group when editing
+    Private Sub tabOperations_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles tabOperations.SelectedIndexChanged
+        If tabOperations.SelectedTab Is TabPage3 AndAlso trvGroups.Nodes.Count = 0 Then
+            m_Operation.LoadGroups(trvGroups, ExpNodesCode, "000")
+            Dim Found() As TreeNode = trvGroups.Nodes.Find(CStr(m_Operation.Operation.GroupID), True)
+            If m_Action = ActionType.Edit AndAlso Found.Length > 0 Then trvGroups.SelectedNode = Found(0)
+        End If
+    End Sub
+
     Private Sub OperationsEditForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         tbCode.Focus()
     End Sub
@@ -257,6 +270,20 @@ Partial Public Class OperationsEditForm
         Dim expnodes As New ArrayList
         expnodes = CType(ExpNodesCode.Clone, ArrayList)
         strCode = trvGroups.SelectedNode.Tag.ToString()
+        Dim GroupName As String = InputBox(Operations.Rm.GetString("strNewGroup"), Text)
+        If GroupName <> "" Then
+            ' Under the selected group, or at the top for the root; the code after its last sibling's
+            Dim Parent As TreeNode = trvGroups.SelectedNode, Last As Integer
+            If strCode = "000" Then strCode = ""
+            For Each Child As TreeNode In Parent.Nodes
+                Last = Math.Max(Last, CInt(Strings.Right(CStr(Child.Tag), 3)))
+            Next
+            strCode = strCode & (Last + 1).ToString("000")
+            m_Operation.CreateCommand("INSERT INTO OperationsGroups (Code, Name) VALUES (@p0, @p1)", strCode, GroupName).ExecuteNonQuery()
+            m_RefreshGroups = m_RefreshGroups Or GroupsAction.Reload
+            m_Operation.LoadGroups(trvGroups, expnodes, strCode)
+            ExpNodesCode = expnodes
+        End If
         trvGroups.Focus()
     End Sub
 
@@ -265,6 +292,13 @@ Partial Public Class OperationsEditForm
         Dim expnodes As New ArrayList
         expnodes = CType(ExpNodesCode.Clone, ArrayList)
         strCode = trvGroups.SelectedNode.Tag.ToString()
+        Dim GroupName As String = InputBox(Operations.Rm.GetString("strRenameGroup"), Text, trvGroups.SelectedNode.Text)
+        If GroupName <> "" Then
+            m_Operation.CreateCommand("UPDATE OperationsGroups SET Name = @p0 WHERE Code = @p1", GroupName, strCode).ExecuteNonQuery()
+            m_RefreshGroups = m_RefreshGroups Or GroupsAction.Reload
+            m_Operation.LoadGroups(trvGroups, expnodes, strCode)
+            ExpNodesCode = expnodes
+        End If
         trvGroups.Focus()
     End Sub
 
@@ -272,8 +306,12 @@ Partial Public Class OperationsEditForm
         Dim bres As Boolean
         Dim expnodes As New ArrayList
         Dim deleteNode As New TreeNode
+        Dim Prompt As String = "strDelGroupPrompt"
         If trvGroups.SelectedNode.GetNodeCount(True) > 0 Then
+            Prompt = "strDelGroupWithSubgroups"
         End If
+        bres = MessageBox.Show(m_Operation.GetResStringWithParams(Operations.Rm.GetString(Prompt), trvGroups.SelectedNode.Text), _
+            Text, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes
         If Not bres Then
             trvGroups.Focus()
             Exit Sub
@@ -292,8 +330,16 @@ Partial Public Class OperationsEditForm
             sgnewSelectedNode = CStr(trvGroups.Nodes(0).Tag)
         End If
         m_RefreshGroups = m_RefreshGroups Or GroupsAction.Reload
+        ' The group goes with its subgroups, and their items to no group
+        Dim Codes As String = CStr(trvGroups.SelectedNode.Tag)
         If trvGroups.SelectedNode.GetNodeCount(True) > 0 Then
+            Codes = Codes & "%"
         End If
+        m_Operation.CreateCommand("UPDATE Operations SET GroupID = -1 WHERE GroupID IN " & _
+            "(SELECT ID FROM OperationsGroups WHERE Code LIKE @p0)", Codes).ExecuteNonQuery()
+        m_Operation.CreateCommand("DELETE FROM OperationsGroups WHERE Code LIKE @p0", Codes).ExecuteNonQuery()
+        m_Operation.Load()
+        m_Operation.LoadGroups(trvGroups, expnodes, sgnewSelectedNode)
         ExpNodesCode.Clear()
         ExpNodesCode = expnodes
         trvGroups.Focus()

@@ -333,20 +333,29 @@ exit_:
             Dim lastSelectedGroup As String
             If Not IsNothing(ExpNodes) Then
                 lastSelectedGroup = ExpNodes.Item(ExpNodes.Count - 1).ToString
+                ExpNodes.RemoveAt(ExpNodes.Count - 1)
             Else
                 lastSelectedGroup = "000"
             End If
             ' A pending GroupCode is cleared and the grid is repositioned on OperationID.
             If m_Operation.GroupCode <> "" Then
+                lastSelectedGroup = m_Operation.GroupCode
                 m_Operation.GroupCode = ""
                 m_Operation.Find(m_Operation.OperationID)
             End If
+            ' The tree is filled afresh with the kept groups expanded: Clear empties ExpNodes too, which
+            ' is the same list, and the expand events add the codes back.
+            Dim KeptCodes As New ArrayList
+            If Not IsNothing(ExpNodes) Then KeptCodes.AddRange(ExpNodes)
             ExpNodesCode.Clear()
             If Not IsNothing(ExpNodes) Then
                 ' ExpNodesCode now refers to the same list as trvGroups.Tag, so expand and
                 ' collapse events update that list in place.
                 ExpNodesCode = ExpNodes
             End If
+            m_Operation.LoadGroups(trvGroups, KeptCodes, lastSelectedGroup)
+            ' The CheckBox sender filters by the group although the tree is not on screen yet.
+            If chbGroups.Checked Then trvGroups_AfterSelect(chbGroups, Nothing)
             m_Operation.SelectedOperations.Clear()
 
             ' GridColumnStyles returns Nothing for a missing mapping name and IndexOf(Nothing) is
@@ -744,6 +753,9 @@ exit_:
 
         needRefresh = CType(frmSender, OperationsEditForm).RefreshGroups And _
             OperationsEditForm.GroupsAction.All
+        If CType(frmSender, OperationsEditForm).RefreshGroups And OperationsEditForm.GroupsAction.Reload Then
+            m_Operation.LoadGroups(trvGroups, tmp, oldGroupCode)
+        End If
 
         If CType(frmSender, OperationsEditForm).FormResult = Windows.Forms.DialogResult.OK Then
 
@@ -757,6 +769,7 @@ exit_:
         End If
         ExpNodesCode.Clear()
         ExpNodesCode = tmp
+        If needRefresh Then m_Operation.Find(oldOperationID)
     End Sub
 
     ''' <summary>
@@ -785,6 +798,7 @@ exit_:
             currId = m_Operation.GetID(dgView.CurrentRowIndex)
         End If
 
+        If Not IsNothing(trvGroups.SelectedNode) Then groupId = CInt(trvGroups.SelectedNode.Name)
         ' 0 means no group and is mapped to -1, the value btnNew and btnEdit store for items
         ' outside any group.
         If groupId = 0 Then
@@ -823,18 +837,35 @@ exit_:
 
     End Sub
 
+    ' Pressing on a row and moving drags that item (its ID) towards the groups tree
+    Private Sub dgView_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgView.MouseMove
+        If e.Button = MouseButtons.Left AndAlso dgView.HitTest(e.X, e.Y).Type = DataGrid.HitTestType.Cell Then
+            dgView.DoDragDrop(m_Operation.GetID(dgView.CurrentRowIndex), DragDropEffects.Move)
+        End If
+    End Sub
+
     Private Sub trvGroups_DragEnter(ByVal sender As Object, _
             ByVal e As System.Windows.Forms.DragEventArgs) Handles trvGroups.DragEnter
-
+        trvGroups_DragOver(sender, e)
 
     End Sub
 
     Private Sub trvGroups_DragOver(ByVal sender As Object, _
             ByVal e As System.Windows.Forms.DragEventArgs) Handles trvGroups.DragOver
-
+        If e.Data.GetDataPresent(GetType(Integer)) AndAlso _
+                Not IsNothing(trvGroups.GetNodeAt(trvGroups.PointToClient(New Point(e.X, e.Y)))) Then
+            e.Effect = DragDropEffects.Move
+        Else
+            e.Effect = DragDropEffects.None
+        End If
 
     End Sub
     Private Sub trvGroups_DragDrop(ByVal sender As Object, _
             ByVal e As System.Windows.Forms.DragEventArgs) Handles trvGroups.DragDrop
+        Dim Node As TreeNode = trvGroups.GetNodeAt(trvGroups.PointToClient(New Point(e.X, e.Y)))
+        If e.Data.GetDataPresent(GetType(Integer)) AndAlso Not IsNothing(Node) Then
+            m_Operation.ChangeOperationGroup(CInt(e.Data.GetData(GetType(Integer))), CInt(Node.Name))
+            ResizeGridColumns()
+        End If
     End Sub
 End Class

@@ -145,6 +145,8 @@ Public Class Operations
             Else
                 m_Dataview.RowFilter = ""
             End If
+            ' Mono's DataView tells nothing when a filter brings rows back into an empty view.
+            If Not IsNothing(Cm) Then Cm.Refresh()
         End Set
     End Property
     Public Shared ReadOnly Property GetPath() As String
@@ -307,6 +309,16 @@ Public Class Operations
                 m_Dataview.RowFilter = Filter
             End If
 
+            ' Mono's DataGrid keeps its row selection when its data changes, and fails later on selected
+            ' rows that are gone: the rows are unselected while they are still there.
+            If Not IsNothing(m_OperationsForm.dgView.DataSource) Then
+                Try
+                    For i As Integer = 0 To CType(m_OperationsForm.dgView.DataSource, DataView).Count - 1
+                        m_OperationsForm.dgView.UnSelect(i)
+                    Next
+                Catch ex As IndexOutOfRangeException
+                End Try
+            End If
             m_OperationsForm.dgView.DataSource = m_Dataview
             KeepGridHandle()
             Cm = m_OperationsForm.dgView.BindingContext.Item(m_Dataview)
@@ -348,6 +360,30 @@ Public Class Operations
             Return DialogResult.Cancel
         End Try
     End Function
+
+    ' Fills a groups tree from OperationsGroups. The root, Tag "000", stands for no group; each
+    ' group sits under the group whose code is its own less the last three digits. A node's Tag is
+    ' its code and its Name the group's ID (-1 for the root). The nodes whose codes are in Expanded
+    ' are expanded, and the one whose code is Selected is selected (the root when there is none).
+    Public Sub LoadGroups(ByVal Tree As TreeView, ByVal Expanded As ArrayList, ByVal Selected As String)
+        Dim Nodes As New Hashtable
+        Dim Code As String
+        Tree.Nodes.Clear()
+        Nodes("") = Tree.Nodes.Add("-1", Rm.GetString("strNoGroup"))
+        Nodes("").Tag = "000"
+        Nodes("000") = Nodes("")
+        Dim Reader As IDataReader = CreateCommand("SELECT ID, Code, Name FROM OperationsGroups ORDER BY Code").ExecuteReader
+        While Reader.Read
+            Code = Reader("Code").ToString
+            Nodes(Code) = Nodes(Code.Substring(0, Code.Length - 3)).Nodes.Add(Reader("ID").ToString, Reader("Name").ToString)
+            Nodes(Code).Tag = Code
+        End While
+        Reader.Close()
+        For Each Code In New ArrayList(Expanded)
+            If Nodes.Contains(Code) Then Nodes(Code).Expand()
+        Next
+        Tree.SelectedNode = If(Nodes(Selected), Nodes(""))
+    End Sub
 
     ' Mono's DataGrid takes a new position only while it has a window handle, which it loses
     ' when the window closes.

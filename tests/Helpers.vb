@@ -13,7 +13,7 @@ Public Module Helpers
 
     ' Empties the tables, then runs the given statements
     Public Sub ResetDatabase(ByVal ParamArray Statements() As String)
-        Query("TRUNCATE Operations, store, objects RESTART IDENTITY")
+        Query("TRUNCATE Operations, store, objects, OperationsGroups RESTART IDENTITY")
         For Each Statement As String In Statements
             Query(Statement)
         Next
@@ -67,6 +67,15 @@ Public Module Helpers
                 If Message IsNot Nothing Then Message(CStr(Box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
                 Box.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = ButtonText).PerformClick()
             End Sub, Function(f) f.GetType.Name = "MessageBoxForm")
+    End Sub
+
+    ' Answers the next input box with Text
+    Public Sub Reply(ByVal Text As String)
+        WhenShown(Of Form)( _
+            Sub(Box)
+                Box.Controls.OfType(Of TextBox).First.Text = Text
+                Box.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+            End Sub, Function(f) f.GetType Is GetType(Form))
     End Sub
 
     ' Makes the call that shows the windows, then raises what the actions on them raised

@@ -28,6 +28,7 @@ Public Class PickingTests
         Dim Items As Operations = StartModule()
         Dim Result = InWindow(Items, _
             Sub(w)
+                w.dgView.UnSelect(0)                   ' as a click on another row does
                 w.dgView.CurrentRowIndex = 3          ' by name: Coffee, Cola, Lemon cola, Tea, Water
                 w.dgView.Select(1)
                 w.dgView.Select(3)
