@@ -238,8 +238,72 @@ exit_:
     End Sub
 
     Private Sub btnPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPrint.Click
+        Dim Document As New Printing.PrintDocument
+        Dim Preview As New PrintPreviewDialog
+        AddHandler Document.BeginPrint, Sub() PrintRow = 0
+        AddHandler Document.PrintPage, AddressOf PrintListPage
+        Preview.Document = Document
+        ' Mono's preview leaves its Print button, the first on its tool bar, doing nothing
+        For Each Bar As Control In Preview.Controls
+            If TypeOf Bar Is ToolBar Then
+                AddHandler CType(Bar, ToolBar).ButtonClick, _
+                    Sub(s As Object, b As ToolBarButtonClickEventArgs)
+                        If b.Button IsNot CType(s, ToolBar).Buttons(0) Then Return
+                        Document.PrintController = New Printing.StandardPrintController
+                        Document.Print()
+                    End Sub
+            End If
+        Next
+        Preview.ShowDialog()
+        Preview.Dispose()
+        Document.Dispose()
 
+    End Sub
 
+    Private PrintRow As Integer
+
+    ''' <summary>
+    ''' Prints the list as the grid shows it: its columns, headers and formats, in the view's order
+    ''' and filter, from PrintRow on. The columns share the page width in proportion to their widths
+    ''' in the grid; the rows that don't fit go on to the next page.
+    ''' </summary>
+    Private Sub PrintListPage(ByVal sender As Object, ByVal e As Printing.PrintPageEventArgs)
+        Dim Columns As GridColumnStylesCollection = dgView.TableStyles("Operations").GridColumnStyles
+        Dim View As DataView = CType(dgView.DataSource, DataView)
+        ' Mono places printed text by points whatever the page unit (its preview by the page unit), so
+        ' a printout is laid out in points.
+        Dim Unit As Single = 1
+        If Not CType(sender, Printing.PrintDocument).PrintController.IsPreview Then
+            e.Graphics.PageUnit = GraphicsUnit.Point
+            Unit = 0.72F
+        End If
+        Dim Margins As New RectangleF(e.MarginBounds.X * Unit, e.MarginBounds.Y * Unit, e.MarginBounds.Width * Unit, e.MarginBounds.Height * Unit)
+        Dim LineHeight As Single = dgView.Font.GetHeight(e.Graphics) * 1.2F
+        Dim Scale, X As Single, Y As Single = Margins.Top
+        Dim Column As DataGridTextBoxColumn, Value As Object
+
+        For Each Column In Columns
+            Scale += Column.Width
+        Next
+        Scale = Margins.Width / Scale
+        X = Margins.Left
+        For Each Column In Columns
+            e.Graphics.DrawString(Column.HeaderText, dgView.Font, Brushes.Black, X, Y)
+            X += Column.Width * Scale
+        Next
+        Y += LineHeight
+        While PrintRow < View.Count AndAlso Y + LineHeight <= Margins.Bottom
+            X = Margins.Left
+            For Each Column In Columns
+                Value = View(PrintRow)(Column.MappingName)
+                If TypeOf Value Is IFormattable Then Value = CType(Value, IFormattable).ToString(Column.Format, Column.FormatInfo)
+                e.Graphics.DrawString(Value.ToString, dgView.Font, Brushes.Black, X, Y)
+                X += Column.Width * Scale
+            Next
+            Y += LineHeight
+            PrintRow += 1
+        End While
+        e.HasMorePages = PrintRow < View.Count
     End Sub
     ''' <summary>
     ''' Item order must match the Case indexes in cbSort_SelectedIndexChanged: 0 Code, 1 Name, 2
@@ -592,7 +656,7 @@ exit_:
         Dim FillWidth As Double = dgView.Width - dgView.TableStyles("Operations").RowHeaderWidth
         If Not IsNothing(dgView.DataSource) Then
             If CType(dgView.DataSource, DataView).Count > dgView.VisibleRowCount Then
-                FillWidth -= dgView.Width
+                FillWidth -= SystemInformation.VerticalScrollBarWidth
             End If
         End If
         FillWidth -= 4

@@ -91,7 +91,7 @@ Public Module Helpers
 
     ' Raises a control's event as the user's key or mouse would (OnKeyPress, OnKeyDown, ...)
     Public Sub Raise(ByVal Target As Control, ByVal Method As String, ByVal Args As EventArgs)
-        GetType(Control).GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {Args})
+        Target.GetType.GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, New Object() {Args})
     End Sub
 
     ' The grid's rows as shown, one column's values

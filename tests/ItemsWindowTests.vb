@@ -26,6 +26,20 @@ Public Class ItemsWindowTests
     End Sub
 
     <Fact>
+    Public Sub TheColumnsShareTheGridWhenTheRowsScroll()
+        Query("INSERT INTO Operations (Code, Name) SELECT g::text, 'Item ' || g FROM generate_series(200, 260) g")
+        Dim Widths As Integer(), Room As Integer
+        WhenShown(Of OperationsForm)( _
+            Sub(Window)
+                Widths = Window.dgView.TableStyles("Operations").GridColumnStyles.Cast(Of DataGridColumnStyle).Select(Function(c) c.Width).ToArray
+                Room = Window.dgView.Width - Window.dgView.TableStyles("Operations").RowHeaderWidth - SystemInformation.VerticalScrollBarWidth
+            End Sub)
+        Showing(Function() StartModule().ShowForm())
+        Assert.All(Widths, Sub(w) Assert.True(w > 0))
+        Assert.InRange(Widths.Sum, Room - 10, Room)
+    End Sub
+
+    <Fact>
     Public Sub InitAnswersFalseForAConnectionThatCannotOpen()
         Dim Items As New Operations
         Assert.False(Items.Init(New Npgsql.NpgsqlConnection(ConnectionString & ";Port=1;Timeout=2")))
