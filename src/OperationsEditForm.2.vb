@@ -273,9 +273,9 @@ Partial Public Class OperationsEditForm
         Dim GroupName As String = InputBox(Operations.Rm.GetString("strNewGroup"), Text)
         If GroupName <> "" Then
             ' Under the selected group, or at the top for the root; the code after its last sibling's
-            Dim Parent As TreeNode = trvGroups.SelectedNode, Last As Integer
+            Dim ParentNode As TreeNode = trvGroups.SelectedNode, Last As Integer
             If strCode = "000" Then strCode = ""
-            For Each Child As TreeNode In Parent.Nodes
+            For Each Child As TreeNode In ParentNode.Nodes
                 Last = Math.Max(Last, CInt(Strings.Right(CStr(Child.Tag), 3)))
             Next
             strCode = strCode & (Last + 1).ToString("000")
