@@ -28,6 +28,7 @@ Public Class PrintTests
         Dim Page As String = ""                                                      ' the PDF printer's file
         For i As Integer = 1 To 100
             Threading.Thread.Sleep(200)
+            If Not Directory.Exists(Folder) Then Continue For
             Dim Pdf As String = Directory.GetFiles(Folder, "*.pdf").FirstOrDefault(Function(f) File.GetLastWriteTime(f) >= Before)
             If Pdf Is Nothing Then Continue For
             Dim Text As New Process With {.StartInfo = New ProcessStartInfo("pdftotext", "-layout """ & Pdf & """ -") With {.RedirectStandardOutput = True, .UseShellExecute = False}}
