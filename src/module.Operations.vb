@@ -145,8 +145,7 @@ Public Class Operations
             Else
                 m_Dataview.RowFilter = ""
             End If
-            ' Mono's DataView tells nothing when a filter brings rows back into an empty view.
-            If Not IsNothing(Cm) Then Cm.Refresh()
+            RefreshRows()
         End Set
     End Property
     Public Shared ReadOnly Property GetPath() As String
@@ -383,6 +382,12 @@ Public Class Operations
             If Nodes.Contains(Code) Then Nodes(Code).Expand()
         Next
         Tree.SelectedNode = If(Nodes(Selected), Nodes(""))
+    End Sub
+
+    ' Mono's DataView tells nothing when a filter brings rows back into an empty view, so the
+    ' grid is told after each filter change.
+    Private Sub RefreshRows()
+        If Not IsNothing(Cm) Then Cm.Refresh()
     End Sub
 
     ' Mono's DataGrid takes a new position only while it has a window handle, which it loses
@@ -835,8 +840,7 @@ Public Class Operations
         End Select
     End Function
     Private Function ReturnResult(ByVal Match As SearchResultsType) As SearchResult
-        ' Mono's DataView tells nothing when a filter brings rows back into an empty view.
-        Cm.Refresh()
+        RefreshRows()
         Cm.Position = 0
         LoadOperation(0)
         Dim Result As SearchResult
@@ -853,8 +857,7 @@ Public Class Operations
     End Function
 
     Private Function ReturnResult(ByVal Match As SearchResultsType, ByVal Position As Integer) As SearchResult
-        ' Mono's DataView tells nothing when a filter brings rows back into an empty view.
-        Cm.Refresh()
+        RefreshRows()
         Cm.Position = Position
         LoadOperation(Position)
         Dim Result As SearchResult
