@@ -480,6 +480,24 @@ exit_:
 
         End Select
     End Sub
+    ' Mono's DataGrid keeps Enter, Esc, Tab, F2 and F3 for its cell editing; with the grid focused
+    ' they act here as AcceptButton, CancelButton and KeyDown do.
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+        If dgView.ContainsFocus Then
+            Select Case keyData
+                Case Keys.Enter
+                    AcceptButton.PerformClick()
+                    Return True
+                Case Keys.Escape
+                    CancelButton.PerformClick()
+                    Return True
+                Case Keys.Tab, Keys.F2, Keys.F3
+                    OnKeyDown(New KeyEventArgs(keyData))
+                    Return True
+            End Select
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
     Private Sub OperationsForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
         If dgView.VisibleRowCount > 0 Then
             dgView.Select(dgView.CurrentRowIndex)

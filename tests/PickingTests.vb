@@ -19,6 +19,11 @@ Public Class PickingTests
         Next
     End Sub
 
+    ' A key as the message loop hands it to the focused grid, before the grid's own handling
+    Private Sub Press(ByVal Window As OperationsForm, ByVal Key As Keys)
+        Window.dgView.PreProcessMessage(Message.Create(Window.dgView.Handle, &H100, New IntPtr(Key), IntPtr.Zero))  ' WM_KEYDOWN
+    End Sub
+
     Private Function CurrentName(ByVal Window As OperationsForm) As String
         Return Window.dgView(Window.dgView.CurrentRowIndex, 1).ToString
     End Function
@@ -53,6 +58,27 @@ Public Class PickingTests
                 Raise(w.dgView, "OnDoubleClick", EventArgs.Empty)
             End Sub)
         Assert.Equal("Coffee", Edited)
+    End Sub
+
+    <Fact>
+    Public Sub EnterEscAndF3FromTheGridActAsOkCancelAndEdit()
+        Dim Items As Operations = StartModule()
+        Assert.Equal(DialogResult.OK, InWindow(Items, _
+            Sub(w)
+                Type(w, "wa")
+                Press(w, Keys.Enter)
+            End Sub))
+        Assert.Equal("Water", Items.Operation.Name)
+        Dim Closed As DialogResult, Edited As String
+        InWindow(Items, _
+            Sub(w)
+                WhenShown(Of OperationsEditForm)(Sub(d) Edited = d.tbName.Text)
+                Press(w, Keys.F3)
+                Press(w, Keys.Escape)
+                Closed = w.DialogResult
+            End Sub)
+        Assert.Equal("Coffee", Edited)
+        Assert.Equal(DialogResult.Cancel, Closed)
     End Sub
 
     <Fact>
