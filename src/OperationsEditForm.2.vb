@@ -87,14 +87,14 @@ Partial Public Class OperationsEditForm
                 Dim sql As String
                 Try
                     sql = "SELECT Code FROM Operations " & _
-                        "WHERE Code = '" + m_Operation.Operation.Code + "'"
-                    If Not IsNothing(m_Operation.CreateCommand(sql).ExecuteScalar) Then
+                        "WHERE Code = @p0"
+                    If Not IsNothing(m_Operation.CreateCommand(sql, m_Operation.Operation.Code).ExecuteScalar) Then
                         Refuse(tbCode, "strCodeExists", m_Operation.Operation.Code)
                         Exit Sub
                     End If
                     sql = "SELECT Name FROM Operations " & _
-                        "WHERE Name = '" + m_Operation.Operation.Name + "'"
-                    If Not IsNothing(m_Operation.CreateCommand(sql).ExecuteScalar) Then
+                        "WHERE Name = @p0"
+                    If Not IsNothing(m_Operation.CreateCommand(sql, m_Operation.Operation.Name).ExecuteScalar) Then
                         Refuse(tbName, "strNameExists", m_Operation.Operation.Name)
                         Exit Sub
                     End If
@@ -105,9 +105,9 @@ Partial Public Class OperationsEditForm
             Case ActionType.Edit                 'Edit operation
                 Try
                     Dim sql As String = "SELECT Code FROM Operations " & _
-                        "WHERE Code = '" + m_Operation.Operation.Code + "' " + _
+                        "WHERE Code = @p0 " + _
                         "AND ID <> " + CStr(m_Operation.Operation.ID)
-                    If Not IsNothing(m_Operation.CreateCommand(sql).ExecuteScalar) Then
+                    If Not IsNothing(m_Operation.CreateCommand(sql, m_Operation.Operation.Code).ExecuteScalar) Then
                         Refuse(tbCode, "strCodeExists", m_Operation.Operation.Code)
                         Exit Sub
                     End If

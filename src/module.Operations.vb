@@ -410,16 +410,16 @@ Public Class Operations
         strSQL = strSQL & " PriceIn, PriceOut1, PriceOut2, PriceOut3, PriceOut4, PriceOut5, "
         strSQL = strSQL & " PriceOut6, PriceOut7, PriceOut8, PriceOut9, PriceOut10, MinQtty, NormalQtty, Description, "
         strSQL = strSQL & " Type, IsRecipe, TaxGroup, IsVeryUsed,GroupID) VALUES ("
-        strSQL = strSQL & "'" & Operation.Code & "', "
-        strSQL = strSQL & "'" & Operation.Name & "', "
-        strSQL = strSQL & "'" & Operation.BarCode1 & "', "
-        strSQL = strSQL & "'" & Operation.BarCode2 & "', "
-        strSQL = strSQL & "'" & Operation.BarCode3 & "', "
-        strSQL = strSQL & "'" & Operation.Catalog1 & "', "
-        strSQL = strSQL & "'" & Operation.Catalog2 & "', "
-        strSQL = strSQL & "'" & Operation.Catalog3 & "', "
-        strSQL = strSQL & "'" & Operation.Measure1 & "', "
-        strSQL = strSQL & "'" & Operation.Measure2 & "', "
+        strSQL = strSQL & "@p0, "
+        strSQL = strSQL & "@p1, "
+        strSQL = strSQL & "@p2, "
+        strSQL = strSQL & "@p3, "
+        strSQL = strSQL & "@p4, "
+        strSQL = strSQL & "@p5, "
+        strSQL = strSQL & "@p6, "
+        strSQL = strSQL & "@p7, "
+        strSQL = strSQL & "@p8, "
+        strSQL = strSQL & "@p9, "
         strSQL = strSQL & Operation.Ratio & ", "
         strSQL = strSQL & Operation.PriceIn & ", "
         strSQL = strSQL & Operation.PriceOut1 & ", "
@@ -434,7 +434,7 @@ Public Class Operations
         strSQL = strSQL & Operation.PriceOut10 & ", "
         strSQL = strSQL & Operation.MinQtty & ", "
         strSQL = strSQL & Operation.NominalQtty & ", "
-        strSQL = strSQL & "'" & Operation.Description & "', "
+        strSQL = strSQL & "@p10, "
         strSQL = strSQL & CStr(Operation.Type) & ", "
         strSQL = strSQL & CInt(Operation.IsRecipe).ToString & ", "
         strSQL = strSQL & CStr(Operation.TaxGroup) & ", "
@@ -442,7 +442,7 @@ Public Class Operations
         strSQL = strSQL & CStr(Operation.GroupID) & ")"
 
         Try
-            CreateCommand(strSQL).ExecuteNonQuery()
+            CreateCommand(strSQL, Operation.Code, Operation.Name, Operation.BarCode1, Operation.BarCode2, Operation.BarCode3, Operation.Catalog1, Operation.Catalog2, Operation.Catalog3, Operation.Measure1, Operation.Measure2, Operation.Description).ExecuteNonQuery()
             Result = CInt(CreateCommand("SELECT MAX(ID) FROM Operations").ExecuteScalar)
         Catch ex As Exception
             Return False
@@ -460,20 +460,20 @@ Public Class Operations
     Public Function Edit() As Boolean
 
         Dim strSQL As String = "UPDATE Operations SET "
-        strSQL = strSQL & " Code = '" & Operation.Code & "', "
-        strSQL = strSQL & " Name = '" & Operation.Name & "', "
-        strSQL = strSQL & " BarCode1 = '" & Operation.BarCode1 & "', "
-        strSQL = strSQL & " BarCode2 = '" & Operation.BarCode2 & "', "
-        strSQL = strSQL & " BarCode3 = '" & Operation.BarCode3 & "', "
-        strSQL = strSQL & " Catalog1 = '" & Operation.Catalog1 & "', "
-        strSQL = strSQL & " Catalog2 = '" & Operation.Catalog2 & "', "
-        strSQL = strSQL & " Catalog3 = '" & Operation.Catalog3 & "', "
-        strSQL = strSQL & " Measure1 = '" & Operation.Measure1 & "', "
-        strSQL = strSQL & " Measure2 = '" & Operation.Measure2 & "', "
+        strSQL = strSQL & " Code = @p0, "
+        strSQL = strSQL & " Name = @p1, "
+        strSQL = strSQL & " BarCode1 = @p2, "
+        strSQL = strSQL & " BarCode2 = @p3, "
+        strSQL = strSQL & " BarCode3 = @p4, "
+        strSQL = strSQL & " Catalog1 = @p5, "
+        strSQL = strSQL & " Catalog2 = @p6, "
+        strSQL = strSQL & " Catalog3 = @p7, "
+        strSQL = strSQL & " Measure1 = @p8, "
+        strSQL = strSQL & " Measure2 = @p9, "
         strSQL = strSQL & " Ratio = " & Operation.Ratio & ", "
         strSQL = strSQL & " MinQtty = " & Operation.MinQtty & ", "
         strSQL = strSQL & " NormalQtty = " & Operation.NominalQtty & ", "
-        strSQL = strSQL & " Description = '" & Operation.Description & "', "
+        strSQL = strSQL & " Description = @p10, "
         strSQL = strSQL & " Type = " & CStr(Operation.Type) & ", "
         strSQL = strSQL & " IsRecipe = " & CInt(Operation.IsRecipe).ToString & ", "
         strSQL = strSQL & " TaxGroup = " & CStr(Operation.TaxGroup) & ", "
@@ -482,7 +482,7 @@ Public Class Operations
         strSQL = strSQL & " WHERE ID = " & Operation.ID
 
         Try
-            CreateCommand(strSQL).ExecuteNonQuery()
+            CreateCommand(strSQL, Operation.Code, Operation.Name, Operation.BarCode1, Operation.BarCode2, Operation.BarCode3, Operation.Catalog1, Operation.Catalog2, Operation.Catalog3, Operation.Measure1, Operation.Measure2, Operation.Description).ExecuteNonQuery()
         Catch ex As Exception
             Return False
         End Try
@@ -880,15 +880,15 @@ Public Class Operations
         Dim DataReader As IDataReader
         If Trim(Search) = "" Then Return False
 
-        Dim strSQL As String = "SELECT * FROM Operations WHERE (Barcode1 = '" & Search & "'"
-        strSQL = strSQL & " OR Barcode2 = '" & Search & "'"
-        strSQL = strSQL & " OR Barcode3 = '" & Search & "'"
-        strSQL = strSQL & " OR Catalog1 = '" & Search & "'"
-        strSQL = strSQL & " OR Catalog2 = '" & Search & "'"
-        strSQL = strSQL & " OR Catalog3 = '" & Search & "')"
+        Dim strSQL As String = "SELECT * FROM Operations WHERE (Barcode1 = @p0"
+        strSQL = strSQL & " OR Barcode2 = @p0"
+        strSQL = strSQL & " OR Barcode3 = @p0"
+        strSQL = strSQL & " OR Catalog1 = @p0"
+        strSQL = strSQL & " OR Catalog2 = @p0"
+        strSQL = strSQL & " OR Catalog3 = @p0)"
 
         Try
-            DataReader = CreateCommand(strSQL).ExecuteReader
+            DataReader = CreateCommand(strSQL, Search).ExecuteReader
         Catch ex As Exception
             Return False
         End Try

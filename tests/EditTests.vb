@@ -27,10 +27,11 @@ Public Class EditTests
                 d.tbCode.Text = "103"
                 d.tbName.Text = "Juice"
                 d.cbMeasure1.Text = "box"
+                d.tbDescription.Text = "Kid's size"
                 d.btnOK.PerformClick()
             End Sub)
         Assert.Equal("Juice", Names(0))
-        Assert.Equal("box", Query("SELECT Measure1 FROM Operations WHERE Code = '103' AND Name = 'Juice'"))
+        Assert.Equal("box", Query("SELECT Measure1 FROM Operations WHERE Code = '103' AND Name = 'Juice' AND Description = 'Kid''s size'"))
     End Sub
 
     <Fact>
@@ -39,6 +40,7 @@ Public Class EditTests
             Sub(d)
                 Assert.Equal("Water", d.tbName.Text)
                 d.tbName.Text = "Water 0.5"
+                d.tbDescription.Text = "Kid's size"
                 d.btnOK.PerformClick()
             End Sub, 2)
         Assert.Contains("Water 0.5", Names)
@@ -65,16 +67,20 @@ Public Class EditTests
 
     <Fact>
     Public Sub FindByBarcodeFindsACatalogueNumberAndNotABlank()
+        Query("UPDATE Operations SET BarCode3 = 'O''K-1' WHERE Name = 'Water'")
         Dim Items As Operations = StartModule()
         Assert.True(Items.FindByBarcode("C-77"))
         Assert.Equal("Cola", Items.Operation.Name)
+        Assert.True(Items.FindByBarcode("O'K-1"))
+        Assert.Equal("Water", Items.Operation.Name)
         Assert.False(Items.FindByBarcode("nothing"))
         Assert.False(Items.FindByBarcode(" "))
     End Sub
 
     <Fact>
     Public Sub DuplicateCodeOrNameIsRefusedAndTheDialogStaysOpen()
-        For Each Duplicate In {({"101", "Lemonade"}), ({"104", "Cola"})}
+        Query("UPDATE Operations SET Name = 'Kid''s' WHERE Name = 'Water'")
+        For Each Duplicate In {({"101", "Lemonade"}), ({"104", "Cola"}), ({"104", "Kid's"})}
             Dim Message As String, StillOpen As Boolean
             InDialog(StartModule(), Function(w) w.btnNew, _
                 Sub(d)
@@ -92,16 +98,19 @@ Public Class EditTests
 
     <Fact>
     Public Sub EditingKeepsOtherItemsCodesOut()
-        Dim StillOpen As Boolean
-        InDialog(StartModule(), Function(w) w.btnEdit, _
-            Sub(d)
-                d.tbCode.Text = "101"
-                Answer("OK")
-                d.btnOK.PerformClick()
-                StillOpen = d.Visible
-            End Sub, 2)
-        Assert.True(StillOpen)
-        Assert.Equal("102", Query("SELECT Code FROM Operations WHERE Name = 'Water'"))
+        Query("UPDATE Operations SET Code = '1''0' WHERE Name = 'Base'")
+        For Each Code In {"101", "1'0"}
+            Dim StillOpen As Boolean
+            InDialog(StartModule(), Function(w) w.btnEdit, _
+                Sub(d)
+                    d.tbCode.Text = Code
+                    Answer("OK")
+                    d.btnOK.PerformClick()
+                    StillOpen = d.Visible
+                End Sub, 2)
+            Assert.True(StillOpen)
+            Assert.Equal("102", Query("SELECT Code FROM Operations WHERE Name = 'Water'"))
+        Next
     End Sub
 
     <Fact>
