@@ -306,8 +306,8 @@ exit_:
         e.HasMorePages = PrintRow < View.Count
     End Sub
     ''' <summary>
-    ''' Item order must match the Case indexes in cbSort_SelectedIndexChanged: 0 Code, 1 Name, 2
-    ''' Measure1, 3 PriceIn, 4 PriceOut, 5 Quantity.
+    ''' The entries are the column names that cbSort_SelectedIndexChanged sorts by, so they still
+    ''' match after OperationsForm_Load removes PriceIn or Quantity.
     ''' </summary>
     Private Sub FillSortCombo(ByVal selIndex As Integer)
         Try
@@ -350,7 +350,7 @@ exit_:
             ElseIf map = "Measure1" Then
                 cbSort.SelectedIndex = 2
                 m_Operation.strSortColumn = "Measure1"
-                m_Operation.SortGridByString("IsVeryUsed,  Measure1,  Code, Name, PriceIn, PriceOut, Quantity, ID")
+                m_Operation.SortGridByString("IsVeryUsed,  Measure1,  Name, Code, PriceIn, PriceOut, Quantity, ID")
 
             ElseIf map = "PriceIn" Then
                 ' IndexOf is used for these entries because OperationsForm_Load may have removed
@@ -361,7 +361,7 @@ exit_:
             ElseIf map = "PriceOut" Then
                 cbSort.SelectedIndex = cbSort.Items.IndexOf(Operations.Rm.GetString("strPriceOut"))
                 m_Operation.strSortColumn = "PriceOut"
-                m_Operation.SortGridByString("IsVeryUsed, Name, PriceOut, Code, Measure1, PriceIn, Quantity, ID")
+                m_Operation.SortGridByString("IsVeryUsed, PriceOut, Name, Code, Measure1, PriceIn, Quantity, ID")
             ElseIf map = "Quantity" Then
                 cbSort.SelectedIndex = cbSort.Items.IndexOf(Operations.Rm.GetString("strQtty"))
                 m_Operation.strSortColumn = "Quantity"
@@ -542,25 +542,25 @@ exit_:
             ' The current row's ID is taken before resorting and found again afterwards, so the
             ' same item stays current.
             Dim OpID As Integer = m_Operation.GetID(dgView.CurrentRowIndex)
-            Select Case cbSort.SelectedIndex
-                Case 0
+            Select Case cbSort.SelectedItem
+                Case Operations.Rm.GetString("strCode")
                     m_Operation.strSortColumn = "Code"
                     ' IsVeryUsed always leads the sort so those rows stay grouped, and ID comes
                     ' last so rows that are equal on every other column keep a fixed order.
                     CType(dgView.DataSource, DataView).Sort = "IsVeryUsed, Code, Name, Measure1, PriceIn, PriceOut, Quantity, ID"
-                Case 1
+                Case Operations.Rm.GetString("strName")
                     m_Operation.strSortColumn = "Name"
                     CType(dgView.DataSource, DataView).Sort = "IsVeryUsed, Name, Code, Measure1, PriceIn, PriceOut, Quantity, ID"
-                Case 2
+                Case Operations.Rm.GetString("strMea")
                     m_Operation.strSortColumn = "Measure1"
                     CType(dgView.DataSource, DataView).Sort = "IsVeryUsed, Measure1, Name, Code,  PriceIn, PriceOut, Quantity, ID"
-                Case 3
+                Case Operations.Rm.GetString("strPriceIn")
                     m_Operation.strSortColumn = "PriceIn"
                     CType(dgView.DataSource, DataView).Sort = "IsVeryUsed,  PriceIn, Name, Code,  Measure1, PriceOut, Quantity, ID"
-                Case 4
+                Case Operations.Rm.GetString("strPriceOut")
                     m_Operation.strSortColumn = "PriceOut"
                     CType(dgView.DataSource, DataView).Sort = "IsVeryUsed,  PriceOut, Name, Code,  Measure1, PriceIn, Quantity, ID"
-                Case 5
+                Case Operations.Rm.GetString("strQtty")
                     m_Operation.strSortColumn = "Quantity"
                     CType(dgView.DataSource, DataView).Sort = "IsVeryUsed, Quantity, Name, Code,  Measure1, PriceIn, PriceOut, ID"
             End Select

@@ -116,7 +116,15 @@ Public Class PickingTests
                 Orders.Add(String.Join(",", Column(w.dgView, 0)))
                 Orders.Add(w.cbSort.Text)
             End Sub)
-        Assert.Equal({"Water,Tea,Coffee,Lemon cola,Cola", "101,102,201,202,301", "Code"}, Orders)
+        Dim Items As Operations = StartModule()
+        Dim Styles = ItemsWindow(Items).dgView.TableStyles("Operations").GridColumnStyles
+        Styles.Remove(Styles("PriceIn"))                           ' the window drops its Price in entry
+        InWindow(Items, _
+            Sub(w)
+                w.cbSort.SelectedItem = "Price out"
+                Orders.Add(String.Join(",", Column(w.dgView, 1)))
+            End Sub)
+        Assert.Equal({"Water,Tea,Coffee,Lemon cola,Cola", "101,102,201,202,301", "Code", "Lemon cola,Tea,Cola,Water,Coffee"}, Orders)
     End Sub
 
     <Fact>
