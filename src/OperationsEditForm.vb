@@ -34,7 +34,7 @@ Partial Public Class OperationsEditForm
     End Property
 #End Region
 
-#Region "Construnctor"
+#Region "Constructor"
     Public Sub New(ByRef Operation As Operations, ByRef cGroups As Object, ByVal edit As Boolean)
         m_Operation = Operation
         m_Groups = cGroups
