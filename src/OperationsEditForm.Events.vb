@@ -316,18 +316,18 @@ Partial Public Class OperationsEditForm
             trvGroups.Focus()
             Exit Sub
         End If
-        Dim sgnewSelectedNode As String
+        Dim NewSelectedCode As String
 
         expnodes = CType(ExpNodesCode.Clone, ArrayList)
 
         If Not trvGroups.SelectedNode.NextNode Is Nothing Then
-            sgnewSelectedNode = CStr(trvGroups.SelectedNode.NextNode.Tag)
+            NewSelectedCode = CStr(trvGroups.SelectedNode.NextNode.Tag)
         ElseIf Not trvGroups.SelectedNode.PrevNode Is Nothing Then
-            sgnewSelectedNode = CStr(trvGroups.SelectedNode.PrevNode.Tag)
+            NewSelectedCode = CStr(trvGroups.SelectedNode.PrevNode.Tag)
         ElseIf Not trvGroups.SelectedNode.Parent Is Nothing Then
-            sgnewSelectedNode = CStr(trvGroups.SelectedNode.Parent.Tag)
+            NewSelectedCode = CStr(trvGroups.SelectedNode.Parent.Tag)
         Else
-            sgnewSelectedNode = CStr(trvGroups.Nodes(0).Tag)
+            NewSelectedCode = CStr(trvGroups.Nodes(0).Tag)
         End If
         m_RefreshGroups = m_RefreshGroups Or GroupsAction.Reload
         ' The group goes with its subgroups, and their items to no group
@@ -339,7 +339,7 @@ Partial Public Class OperationsEditForm
             "(SELECT ID FROM OperationsGroups WHERE Code LIKE @p0)", Codes).ExecuteNonQuery()
         m_Operation.CreateCommand("DELETE FROM OperationsGroups WHERE Code LIKE @p0", Codes).ExecuteNonQuery()
         m_Operation.Load()
-        m_Operation.LoadGroups(trvGroups, expnodes, sgnewSelectedNode)
+        m_Operation.LoadGroups(trvGroups, expnodes, NewSelectedCode)
         ExpNodesCode.Clear()
         ExpNodesCode = expnodes
         trvGroups.Focus()

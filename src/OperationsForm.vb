@@ -94,17 +94,17 @@ Public Class OperationsForm
     Private Sub btnEdit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEdit.Click
         Dim idx As Integer
         Dim VisRows, pos, CurId As Integer
-        Dim opCode As String
+        Dim GrCode As String
         Dim MyEx As Exception
 
         ' Any exception ends the edit silently, and FormatCols at exit_ still runs.
         Try
 
             If Not IsNothing(trvGroups.SelectedNode) Then
-                opCode = trvGroups.SelectedNode.Tag.ToString
+                GrCode = trvGroups.SelectedNode.Tag.ToString
             Else
                 m_Operation.Operation.GroupID = -1
-                opCode = "000"
+                GrCode = "000"
             End If
             m_Operation.Operation.ID = m_Operation.GetID(dgView.CurrentRowIndex)
             CurId = m_Operation.Operation.ID
@@ -152,7 +152,7 @@ Public Class OperationsForm
 
             f.ShowDialog()
 
-            RefreshGroupsList(f, opCode, CurId)
+            RefreshGroupsList(f, GrCode, CurId)
             pos = m_Operation.Find(CurId).Result
             If pos = Operations.SearchResultsType.PartialMatch Then
                 lbSearch.Text = ""
@@ -326,7 +326,7 @@ exit_:
         End Try
     End Sub
 
-    Private Sub dgOperations_MouseDown(ByVal sender As Object, _
+    Private Sub dgView_MouseDown(ByVal sender As Object, _
             ByVal e As System.Windows.Forms.MouseEventArgs) Handles dgView.MouseDown
         Dim dg As DataGrid
         dg = CType(sender, DataGrid)
@@ -640,7 +640,7 @@ exit_:
         End If
     End Sub
 
-    Private Sub dgOperations_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgView.GotFocus
+    Private Sub dgView_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles dgView.GotFocus
         If dgView.VisibleRowCount > 0 Then
             dgView.Select(dgView.CurrentRowIndex)
         End If
@@ -679,14 +679,14 @@ exit_:
         End If
         FillWidth -= 4
 
-        Dim ChWidth As Integer
-        Dim LastColumnTits As String = dgView.TableStyles("Operations").GridColumnStyles(dgView.TableStyles("Operations").GridColumnStyles.Count - 1).MappingName
+        Dim AssignedWidth As Integer
+        Dim LastColumnName As String = dgView.TableStyles("Operations").GridColumnStyles(dgView.TableStyles("Operations").GridColumnStyles.Count - 1).MappingName
 
         ' The last column is zeroed first because its final width is worked out from the others at
         ' the end.
-        dgView.TableStyles("Operations").GridColumnStyles(LastColumnTits).Width = 0
-        Dim i, ColWidth As Integer
-        ColWidth = 0
+        dgView.TableStyles("Operations").GridColumnStyles(LastColumnName).Width = 0
+        Dim i, CoefficientSum As Integer
+        CoefficientSum = 0
         Dim ms As String
         ' Only columns present in the table style add to the total, so a missing PriceIn or
         ' Quantity column leaves its share to the rest.
@@ -695,25 +695,25 @@ exit_:
             ms = dgView.TableStyles("Operations").GridColumnStyles(i).MappingName
 
             If ms = "Code" Then
-                ColWidth = ColWidth + WidthCoefficient.Code
+                CoefficientSum = CoefficientSum + WidthCoefficient.Code
             ElseIf ms = "Name" Then
-                ColWidth = ColWidth + WidthCoefficient.Name
+                CoefficientSum = CoefficientSum + WidthCoefficient.Name
             ElseIf ms = "Measure1" Then
-                ColWidth = ColWidth + WidthCoefficient.Measure1
+                CoefficientSum = CoefficientSum + WidthCoefficient.Measure1
             ElseIf ms = "Quantity" Then
-                ColWidth = ColWidth + WidthCoefficient.Quantity
+                CoefficientSum = CoefficientSum + WidthCoefficient.Quantity
             ElseIf ms = "PriceIn" Then
-                ColWidth = ColWidth + WidthCoefficient.PriceIn
+                CoefficientSum = CoefficientSum + WidthCoefficient.PriceIn
             ElseIf ms = "PriceOut" Then
-                ColWidth = ColWidth + WidthCoefficient.PriceOut
+                CoefficientSum = CoefficientSum + WidthCoefficient.PriceOut
             End If
 
 
         Next
         ' FillWidth becomes pixels per coefficient unit. With all six columns the units sum to
         ' 102, so a fill width of 510 gives 5 per unit: Code 70, Name 210, Measure1 50.
-        FillWidth = FillWidth / ColWidth
-        ChWidth = 0
+        FillWidth = FillWidth / CoefficientSum
+        AssignedWidth = 0
         ' Stops one short of the last column, which is sized from the remainder below.
         For i = 0 To dgView.TableStyles("Operations").GridColumnStyles.Count - 2
             Dim mapName As String = dgView.TableStyles("Operations").GridColumnStyles(i).MappingName
@@ -721,33 +721,33 @@ exit_:
             If mapName = "Code" Then
                 dgView.TableStyles("Operations").GridColumnStyles("Code").Width = (WidthCoefficient.Code * FillWidth)
 
-                ChWidth = ChWidth + dgView.TableStyles("Operations").GridColumnStyles("Code").Width
+                AssignedWidth = AssignedWidth + dgView.TableStyles("Operations").GridColumnStyles("Code").Width
             ElseIf mapName = "Name" Then
                 dgView.TableStyles("Operations").GridColumnStyles("Name").Width = (WidthCoefficient.Name * FillWidth)
 
-                ChWidth = ChWidth + dgView.TableStyles("Operations").GridColumnStyles("Name").Width
+                AssignedWidth = AssignedWidth + dgView.TableStyles("Operations").GridColumnStyles("Name").Width
             ElseIf mapName = "Measure1" Then
                 dgView.TableStyles("Operations").GridColumnStyles("Measure1").Width = (WidthCoefficient.Measure1 * FillWidth)
 
-                ChWidth = ChWidth + dgView.TableStyles("Operations").GridColumnStyles("Measure1").Width
+                AssignedWidth = AssignedWidth + dgView.TableStyles("Operations").GridColumnStyles("Measure1").Width
             ElseIf mapName = "Quantity" Then
                 dgView.TableStyles("Operations").GridColumnStyles("Quantity").Width = (WidthCoefficient.Quantity * FillWidth)
 
-                ChWidth = ChWidth + dgView.TableStyles("Operations").GridColumnStyles("Quantity").Width
+                AssignedWidth = AssignedWidth + dgView.TableStyles("Operations").GridColumnStyles("Quantity").Width
             ElseIf mapName = "PriceIn" Then
                 dgView.TableStyles("Operations").GridColumnStyles("PriceIn").Width = (WidthCoefficient.PriceIn * FillWidth)
 
-                ChWidth = ChWidth + dgView.TableStyles("Operations").GridColumnStyles("PriceIn").Width
+                AssignedWidth = AssignedWidth + dgView.TableStyles("Operations").GridColumnStyles("PriceIn").Width
             ElseIf mapName = "PriceOut" Then
                 dgView.TableStyles("Operations").GridColumnStyles("PriceOut").Width = (WidthCoefficient.PriceOut * FillWidth)
 
-                ChWidth = ChWidth + dgView.TableStyles("Operations").GridColumnStyles("PriceOut").Width
+                AssignedWidth = AssignedWidth + dgView.TableStyles("Operations").GridColumnStyles("PriceOut").Width
             End If
 
         Next
-        ' FillWidth * ColWidth is the fill width again, so subtracting the widths already assigned
+        ' FillWidth * CoefficientSum is the fill width again, so subtracting the widths already assigned
         ' hands the last column any pixels lost to rounding.
-        dgView.TableStyles("Operations").GridColumnStyles(LastColumnTits).Width = (FillWidth * ColWidth - ChWidth)
+        dgView.TableStyles("Operations").GridColumnStyles(LastColumnName).Width = (FillWidth * CoefficientSum - AssignedWidth)
     End Sub
 
     Private Sub GetSelectedOperations(ByVal ControlPressed As Boolean)

@@ -725,7 +725,7 @@ Public Class Operations
 
     Public Function Find(ByVal ID As Integer) As SearchResult
 
-        Dim ID1 As Integer
+        Dim RowIndex As Integer
         Dim DataView As New DataView(m_Dataview.Table)
         DataView.Sort = m_Dataview.Sort
         Dim Result As SearchResult
@@ -748,9 +748,9 @@ Public Class Operations
             SearchArray(6) = DataView(0)("Quantity")
             SearchArray(7) = DataView(0)("ID")
 
-            ID1 = m_Dataview.Find(GetSearchArray)
+            RowIndex = m_Dataview.Find(GetSearchArray)
 
-            If ID1 <= DataView.Table.Rows.Count And ID1 >= 0 Then Return ReturnResult(SearchResultsType.ExactMatch, ID1)
+            If RowIndex <= DataView.Table.Rows.Count And RowIndex >= 0 Then Return ReturnResult(SearchResultsType.ExactMatch, RowIndex)
 
             If m_filter <> "" Then
                 m_Dataview.RowFilter = m_filter
@@ -758,10 +758,10 @@ Public Class Operations
                 m_Dataview.RowFilter = ""
             End If
 
-            ID1 = m_Dataview.Find(GetSearchArray)
+            RowIndex = m_Dataview.Find(GetSearchArray)
 
-            If ID1 <= m_Dataview.Table.Rows.Count And ID1 >= 0 Then
-                Return ReturnResult(SearchResultsType.ExactMatch, ID1)
+            If RowIndex <= m_Dataview.Table.Rows.Count And RowIndex >= 0 Then
+                Return ReturnResult(SearchResultsType.ExactMatch, RowIndex)
             End If
 
         End If
