@@ -65,7 +65,7 @@ Partial Public Class OperationsEditForm
         Catch x As Exception
             m_Operation.Operation.NominalQtty = 0
         End Try
-        m_Operation.Operation.Type = CType(CByte(cbType.SelectedIndex), Operations.OperationType)
+        m_Operation.Operation.Type = CType(cbType.SelectedIndex, Operations.OperationType)
         m_Operation.Operation.IsVeryUsed = chbIsVeryUsed.Checked
         If (tabOperations.TabCount = 3 AndAlso _
             m_Action = ActionType.Add) Then
@@ -212,7 +212,7 @@ Partial Public Class OperationsEditForm
     End Sub
 
     Private Sub OperationsEditForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim expnodes As New ArrayList
+        Dim expnodes As ArrayList
         Try
             Me.FormResult = DialogResult.Cancel
             expnodes = CType(trvGroups.Tag, ArrayList)
@@ -267,7 +267,7 @@ Partial Public Class OperationsEditForm
 
     Private Sub btnNewGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNewGroup.Click
         Dim strCode As String
-        Dim expnodes As New ArrayList
+        Dim expnodes As ArrayList
         expnodes = CType(ExpNodesCode.Clone, ArrayList)
         strCode = trvGroups.SelectedNode.Tag.ToString()
         Dim GroupName As String = InputBox(Operations.Rm.GetString("strNewGroup"), Text)
@@ -289,7 +289,7 @@ Partial Public Class OperationsEditForm
 
     Private Sub btnEditGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnEditGroup.Click
         Dim strCode As String
-        Dim expnodes As New ArrayList
+        Dim expnodes As ArrayList
         expnodes = CType(ExpNodesCode.Clone, ArrayList)
         strCode = trvGroups.SelectedNode.Tag.ToString()
         Dim GroupName As String = InputBox(Operations.Rm.GetString("strRenameGroup"), Text, trvGroups.SelectedNode.Text)
@@ -304,8 +304,7 @@ Partial Public Class OperationsEditForm
 
     Private Sub btnDeleteGroup_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDeleteGroup.Click
         Dim bres As Boolean
-        Dim expnodes As New ArrayList
-        Dim deleteNode As New TreeNode
+        Dim expnodes As ArrayList
         Dim Prompt As String = "strDelGroupPrompt"
         If trvGroups.SelectedNode.GetNodeCount(True) > 0 Then
             Prompt = "strDelGroupWithSubgroups"

@@ -18,7 +18,6 @@ Public Class OperationsForm
     Dim m_FormResult As Windows.Forms.DialogResult
 
     Private m_Char As String
-    Private Const WM_CHAR As Int32 = &H102
 
     Public Property FormResult() As System.Windows.Forms.DialogResult
         Get
@@ -45,7 +44,7 @@ Public Class OperationsForm
     ''' </summary>
     Private Sub btnNew_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnNew.Click
         Dim GrCode As String
-        Dim OperationIndex, VisRows, CurId As Integer
+        Dim VisRows, CurId As Integer
         Dim GroupIndex As Integer = m_Operation.Cm.Position
         If Not IsNothing(trvGroups.SelectedNode) Then
             GrCode = trvGroups.SelectedNode.Tag.ToString
@@ -188,7 +187,7 @@ exit_:
 
     Private Sub btnDelete_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         Dim M As String
-        Dim CurId, Pos As Integer
+        Dim Pos As Integer
         Dim VisRows As Integer
         Dim MyEx As Exception
         Try
@@ -311,8 +310,6 @@ exit_:
     ''' </summary>
     Private Sub FillSortCombo(ByVal selIndex As Integer)
         Try
-            Dim dgvstyle As New DataGridTableStyle
-            dgvstyle = dgView.TableStyles.Item("Operations")
             cbSort.Items.Clear()
             cbSort.Items.Add(Operations.Rm.GetString("strCode"))
             cbSort.Items.Add(Operations.Rm.GetString("strName"))
@@ -375,7 +372,7 @@ exit_:
     End Sub
 
     Private Sub OperationsForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ExpNodes As New ArrayList
+        Dim ExpNodes As ArrayList
         Dim hp As Windows.Forms.HelpProvider = New Windows.Forms.HelpProvider
         Dim MyEx As Exception
         hp.HelpNamespace = Application.StartupPath & "\help.chm"
@@ -512,7 +509,7 @@ exit_:
     Private Sub OperationsForm_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
         If TypeOf ActiveControl Is TreeView Then Return
         m_Char = e.KeyChar.ToString
-        Dim i, VisRows As Integer
+        Dim VisRows As Integer
         VisRows = dgView.VisibleRowCount
         Dim s As String
         s = lbSearch.Text
@@ -525,7 +522,6 @@ exit_:
         End If
         ' Leading spaces are dropped, so a search never starts with a space.
         s = s.TrimStart
-        s = s
         m_Operation.Find(s, chbFilter.Checked)
         ' ResizeGridColumns compares the view's row count with VisibleRowCount, so widths are
         ' recomputed whenever the visible count changes.
@@ -591,7 +587,6 @@ exit_:
         If dgView.VisibleRowCount > 0 Then
             CurOpId = m_Operation.GetID(dgView.CurrentRowIndex)
         End If
-        Dim groupArgs As System.Windows.Forms.TreeViewEventArgs
         If Me.chbGroups.Checked = False Then    '--Don't use groups
             GetSelectedOperations(True)
 
@@ -613,10 +608,9 @@ exit_:
 
 
                 m_Operation.LoadOperation(dgView.CurrentRowIndex)
-                Dim op As String = ""
                 ' The CheckBox sender keeps trvGroups_AfterSelect from exiting while the tree is
-                ' still hidden. groupArgs is Nothing, and the handler does not read it.
-                trvGroups_AfterSelect(chbGroups, groupArgs)
+                ' still hidden. The handler does not read its event arguments.
+                trvGroups_AfterSelect(chbGroups, Nothing)
                 trvGroups.Visible = Me.chbGroups.Checked
 
                 dgView.Visible = True
@@ -751,7 +745,7 @@ exit_:
     End Sub
 
     Private Sub GetSelectedOperations(ByVal ControlPressed As Boolean)
-        Dim dv As New DataView, r, pos As Integer
+        Dim dv As DataView, r, pos As Integer
         If ControlPressed = False Then
             m_Operation.SelectedOperations.Clear()
             Exit Sub
@@ -826,7 +820,7 @@ exit_:
     ''' </summary>
     Private Sub RefreshGroupsList(ByVal frmSender As Form, ByVal oldGroupCode As String, _
                                   ByVal oldOperationID As Integer)
-        Dim tmp As New ArrayList, i As Integer
+        Dim tmp As ArrayList
         Dim needRefresh As Boolean
         ' Nothing to do when the edit dialog reports no change to the groups.
         If CType(frmSender, OperationsEditForm).RefreshGroups = OperationsEditForm.GroupsAction.None Then Exit Sub
@@ -874,7 +868,6 @@ exit_:
 
 
         Dim currId, groupId As Integer
-        Dim FilterCond As String
 
         If dgView.VisibleRowCount > 0 Then
             currId = m_Operation.GetID(dgView.CurrentRowIndex)

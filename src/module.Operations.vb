@@ -820,23 +820,17 @@ Public Class Operations
     Private Function GetSearchArray() As Object()
         Select Case strSortColumn
             Case "Code"
-                Dim Code As Object() = {SearchArray(0), SearchArray(2), SearchArray(1), SearchArray(3), SearchArray(4), SearchArray(5), SearchArray(6), SearchArray(7)}
-                Return Code
+                Return New Object() {SearchArray(0), SearchArray(2), SearchArray(1), SearchArray(3), SearchArray(4), SearchArray(5), SearchArray(6), SearchArray(7)}
             Case "Name"
-                Dim Name As Object() = {SearchArray(0), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(4), SearchArray(5), SearchArray(6), SearchArray(7)}
-                Return Name
+                Return New Object() {SearchArray(0), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(4), SearchArray(5), SearchArray(6), SearchArray(7)}
             Case "Measure1"
-                Dim Unit As Object() = {SearchArray(0), SearchArray(3), SearchArray(1), SearchArray(2), SearchArray(4), SearchArray(5), SearchArray(6), SearchArray(7)}
-                Return Unit
+                Return New Object() {SearchArray(0), SearchArray(3), SearchArray(1), SearchArray(2), SearchArray(4), SearchArray(5), SearchArray(6), SearchArray(7)}
             Case "PriceIn"
-                Dim PriceIn As Object() = {SearchArray(0), SearchArray(4), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(5), SearchArray(6), SearchArray(7)}
-                Return PriceIn
+                Return New Object() {SearchArray(0), SearchArray(4), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(5), SearchArray(6), SearchArray(7)}
             Case "PriceOut"
-                Dim PriceOut As Object() = {SearchArray(0), SearchArray(5), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(4), SearchArray(6), SearchArray(7)}
-                Return PriceOut
+                Return New Object() {SearchArray(0), SearchArray(5), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(4), SearchArray(6), SearchArray(7)}
             Case "Quantity"
-                Dim Qtty As Object() = {SearchArray(0), SearchArray(6), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(4), SearchArray(5), SearchArray(7)}
-                Return Qtty
+                Return New Object() {SearchArray(0), SearchArray(6), SearchArray(1), SearchArray(2), SearchArray(3), SearchArray(4), SearchArray(5), SearchArray(7)}
         End Select
     End Function
     Private Function ReturnResult(ByVal Match As SearchResultsType) As SearchResult
@@ -1022,7 +1016,7 @@ Public Class Operations
     ' Seting modules visible columns
     Private Function SetVisibleColumns(ByVal ParamArray ColumnsName() As String) As Boolean
         Try
-            Dim OldStyle As New DataGridTableStyle
+            Dim OldStyle As DataGridTableStyle
             Dim NewStyle As New DataGridTableStyle
 
             OldStyle = m_OperationsForm.dgView.TableStyles("Operations")
