@@ -136,7 +136,7 @@ Public Class OperationsForm
             f.tbNominalQtty.Text = m_Operation.Operation.NominalQtty.ToString(m_Operation.pQuantityFormat).TrimStart
             f.chbIsVeryUsed.Checked = m_Operation.Operation.IsVeryUsed
             ' cbType has indexes 0 to 5, so any other stored type opens as index 0.
-            If m_Operation.Operation.Type <= 5 And m_Operation.Operation.Type >= 0 Then
+            If m_Operation.Operation.Type <= Operations.OperationType.Other And m_Operation.Operation.Type >= Operations.OperationType.All Then
                 f.cbType.SelectedIndex = m_Operation.Operation.Type
             Else
                 f.cbType.SelectedIndex = 0
