@@ -1013,7 +1013,7 @@ Public Class Operations
                 Return Operation.PriceOut10
         End Select
     End Function
-    ' Seting modules visible columns
+    ' Setting the module's visible columns
     Private Function SetVisibleColumns(ByVal ParamArray ColumnsName() As String) As Boolean
         Try
             Dim OldStyle As DataGridTableStyle
