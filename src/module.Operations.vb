@@ -384,9 +384,12 @@ Public Class Operations
         Tree.SelectedNode = If(Nodes(Selected), Nodes(""))
     End Sub
 
-    ' Mono's DataView tells nothing when a filter brings rows back into an empty view, so the
-    ' grid is told after each filter change.
+    ' Mono's DataGrid fails when a filter brings rows back into an empty view: it takes the new
+    ' position before its rows, and from then on keeps its current cell. So after each filter change
+    ' the grid takes cells again and is told of the rows.
+    Private Shared ReadOnly SettingCurrentCell As Reflection.FieldInfo = GetType(DataGrid).GetField("setting_current_cell", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
     Private Sub RefreshRows()
+        If Not IsNothing(SettingCurrentCell) Then SettingCurrentCell.SetValue(m_OperationsForm.dgView, False)
         If Not IsNothing(Cm) Then Cm.Refresh()
     End Sub
 

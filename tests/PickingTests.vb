@@ -100,8 +100,10 @@ Public Class PickingTests
                 Found.Add(w.dgView.VisibleRowCount.ToString)
                 Type(w, ChrW(8) & ChrW(8) & ChrW(8) & ChrW(8))
                 Found.Add(String.Join(",", Column(w.dgView, 1)))
+                w.dgView.CurrentRowIndex = 3                        ' as a click on the row does
+                Found.Add(CurrentName(w))
             End Sub)
-        Assert.Equal({"co:Coffee", "20:Coffee", "Coffee,Tea", "Cola,Lemon cola", "0", "2", "Coffee,Cola,Lemon cola,Tea,Water"}, Found)
+        Assert.Equal({"co:Coffee", "20:Coffee", "Coffee,Tea", "Cola,Lemon cola", "0", "2", "Coffee,Cola,Lemon cola,Tea,Water", "Tea"}, Found)
     End Sub
 
     <Fact>
